@@ -378,10 +378,10 @@ Public Class FSTranlist
 		With DataGridView1
 			.Columns("rowid").Width = 35
 			.Columns("brancode").Width = 35
-			.Columns("VochType").Width = 35
-			.Columns("Vochno").Width = 75
-			.Columns("VochDate").Width = 75
-			.Columns("PrtyName").Width = 200
+			.Columns("vochtype").Width = 35
+			.Columns("vochno").Width = 75
+			.Columns("vochdate").Width = 75
+			.Columns("prtyname").Width = 200
 			.Columns("spercode").Width = 100
 			.Columns("spercode").Visible = False
 			.Columns("sperdesc").Width = 150
@@ -389,18 +389,18 @@ Public Class FSTranlist
 			.Columns("pctrdesc").Width = 100
 			.Columns("pctrdesc").HeaderText = "ProfitCenter"
 			.Columns("pctrdesc").Visible = False
-			.Columns("BrandDesc").Width = 100
+			.Columns("branddesc").Width = 100
 			.Columns("branddesc").Visible = True
-			.Columns("ItemCode").Width = 70
-			.Columns("ItemDesc").Width = 250
+			.Columns("itemcode").Width = 70
+			.Columns("itemdesc").Width = 250
 			.Columns("qty").Width = 45
 			.Columns("qty").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-			.Columns("SalesValue").Width = 65
-			.Columns("SalesValue").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+			.Columns("salesvalue").Width = 65
+			.Columns("salesvalue").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 			.Columns("costamnt").Width = 65
 			.Columns("costamnt").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
-			.Columns("Profloss").Width = 65
-			.Columns("Profloss").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
+			.Columns("profloss").Width = 65
+			.Columns("profloss").DefaultCellStyle.Alignment = DataGridViewContentAlignment.MiddleRight
 
 		End With
 		Me.Cursor = Cursors.Default
