@@ -6,7 +6,18 @@ set -eu
 cd "$(dirname "$0")"
 export MONO_IOMAP=all
 nuget=$(dotnet nuget locals global-packages --list | sed 's/^[^:]*: *//')
-x() { if [ -n "${DISPLAY:-}" ]; then "$@"; else xvfb-run -a "$@"; fi; }
+# Runs a command on the display, or on an Xvfb of its own where there is none.
+x() {
+    if [ -n "${DISPLAY:-}" ]; then "$@"; return; fi
+    local num; num=$(mktemp)
+    Xvfb -displayfd 3 -screen 0 1280x1024x24 -nolisten tcp 3>"$num" 2>/dev/null &
+    local xpid=$!
+    while [ ! -s "$num" ]; do kill -0 $xpid || return 1; sleep 0.1; done
+    local rc=0
+    DISPLAY=:$(cat "$num") "$@" || rc=$?
+    kill $xpid; rm -f "$num"
+    return $rc
+}
 case "${1:-}" in
 test)
     dotnet build tests -c Release -nologo -v q
