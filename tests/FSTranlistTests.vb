@@ -117,7 +117,7 @@ Public Class FSTranlistTests
         Dim said As List(Of String) = Show()
         Assert.StartsWith("Please dont use date beyond", Assert.Single(said))
         Assert.Equal(Today.AddDays(-30), f.datefm.Value.Date)
-        Assert.Equal(Today.AddDays(-30).AddDays(30), f.dateto.Value.Date)
+        Assert.Equal(Today, f.dateto.Value.Date)
         Assert.Equal(0, f.DataGridView1.Rows.Count)
     End Sub
 
