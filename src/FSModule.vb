@@ -403,8 +403,8 @@ Module FSModule
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and a.acctgroup='REVENUE' "
         ' Opening amounts use the same two exclusions as the posting parts, so both sides cover
         ' the same set of accounts.
-        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         If Len(Trim(m_branlist)) > 0 Then
             mQuery = mQuery + "and a.brancode in(" & m_branlist & ") "
         End If
@@ -413,8 +413,8 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.amount,0)*a.drcrsign) as closbal from (gltran a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.acctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='REVENUE' "
-        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -429,8 +429,8 @@ Module FSModule
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='REVENUE' "
         ' On link rows the exclusions are tested on the side being summed: dracctcode here, and
         ' cracctcode in the next part.
-        mQuery = mQuery + "and a.dracctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.dracctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.dracctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.dracctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -443,8 +443,8 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.cramount,0)*-1) as closbal from (gltranlink a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.cracctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='REVENUE' "
-        mQuery = mQuery + "and a.cracctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.cracctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.cracctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.cracctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -566,10 +566,12 @@ Module FSModule
         End If
         mQuery = mQuery + "group by a.brancode "
         mQuery = mQuery + "union all "
-        ' Expense block, repeating GetExpenses. It selects by acctgroup, so postings need a
-        ' glaccts row in their own branch.
+        ' Expense block, repeating GetExpenses without the consumed-stock codes, which the block
+        ' above already counts. It selects by acctgroup, so postings need a glaccts row in their
+        ' own branch.
         mQuery = mQuery + "select a.brancode,sum(isnull(a.openamnt,0)) as closbal from glaccts a "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and a.acctgroup='EXPENSES' "
+        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         If Len(Trim(m_branlist)) > 0 Then
             mQuery = mQuery + "and a.brancode in(" & m_branlist & ") "
         End If
@@ -578,6 +580,7 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.amount,0)*a.drcrsign) as closbal from (gltran a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.acctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' "
+        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -590,6 +593,7 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.dramount,0)*1) as closbal from (gltranlink a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.dracctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' "
+        mQuery = mQuery + "and a.dracctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -602,6 +606,7 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.cramount,0)*-1) as closbal from (gltranlink a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.cracctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' "
+        mQuery = mQuery + "and a.cracctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -615,8 +620,8 @@ Module FSModule
         ' exclusions.
         mQuery = mQuery + "select a.brancode,sum(isnull(a.openamnt,0)) as closbal from glaccts a "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and a.acctgroup='REVENUE' "
-        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         If Len(Trim(m_branlist)) > 0 Then
             mQuery = mQuery + "and a.brancode in(" & m_branlist & ") "
         End If
@@ -625,8 +630,8 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.amount,0)*a.drcrsign) as closbal from (gltran a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.acctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='REVENUE' "
-        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.acctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -639,8 +644,8 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.dramount,0)*1) as closbal from (gltranlink a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.dracctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='REVENUE' "
-        mQuery = mQuery + "and a.dracctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.dracctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.dracctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.dracctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -653,8 +658,8 @@ Module FSModule
         mQuery = mQuery + "select a.brancode,sum(isnull(a.cramount,0)*-1) as closbal from (gltranlink a "
         mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.cracctcode) "
         mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='REVENUE' "
-        mQuery = mQuery + "and a.cracctcode not in(select distinct x.salecode from icitemctrl x) "
-        mQuery = mQuery + "and a.cracctcode not in(select distinct y.conscode from icitemctrl y) "
+        mQuery = mQuery + "and a.cracctcode not in(select distinct x.salecode from icitemctrl x where x.salecode is not null) "
+        mQuery = mQuery + "and a.cracctcode not in(select distinct y.conscode from icitemctrl y where y.conscode is not null) "
         mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
         If Len(Trim(m_pctrdesc)) > 0 Then
             mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "

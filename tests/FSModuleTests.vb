@@ -62,11 +62,18 @@ Public Class FSModuleTests
         Exec("update glaccts set acctgroup='REVENUE' where acctcode='C1'")
         PostTrading()
         Assert.Equal(-500D, Bal(GetOtherIncome("", "", dFm, dTo), 1))
+        ' A control row with no sales or consumed-stock code excludes nothing.
+        Exec("insert into icitemctrl values('S2',null),(null,'C2')")
+        Assert.Equal(-500D, Bal(GetOtherIncome("", "", dFm, dTo), 1))
     End Sub
 
     <Fact>
     Public Sub GetNetPNL_AddsTheFourBlocks()
         PostTrading()
+        Assert.Equal(-2000D, Bal(GetNetPNL("", "", dFm, dTo), 1))
+        ' A consumed-stock account in the expense group counts once; a control row with a null
+        ' code leaves the other income in.
+        Exec("update glaccts set acctgroup='EXPENSES' where acctcode='C1'; insert into icitemctrl values('S2',null)")
         Assert.Equal(-2000D, Bal(GetNetPNL("", "", dFm, dTo), 1))
     End Sub
 
