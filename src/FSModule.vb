@@ -729,22 +729,22 @@ Module FSModule
             mQuery = mQuery + "union all "
             mQuery = mQuery + "select a.acctcode,a.acctdesc,"
             For x As Integer = 0 To aBranMain.Rows.Count - 1
-                ' Branches are matched by numeric value, not text, so codes "01" and "1" count as
-                ' the same branch. A code with no leading number gives Val 0.
-                If Val(aBranMain.Rows(x)("brancode")) = Val(aBranMain.Rows(y)("brancode")) Then
+                ' Branches are matched by their trimmed code, the same text that names the column.
+                If Trim(aBranMain.Rows(x)("brancode")) = Trim(aBranMain.Rows(y)("brancode")) Then
                     mQuery = mQuery + "sum(isnull(a.openamnt,0)) as Branch_" & Trim(aBranMain.Rows(x)("brancode")) & ","
                 Else
                     mQuery = mQuery + "0000000000.00 as Branch_" & Trim(aBranMain.Rows(x)("brancode")) & ","
                 End If
             Next
             mQuery = mQuery + "sum(isnull(a.openamnt,0)) as TAmount from glaccts a "
-            ' The branch code is written as a bare number, so a.brancode is compared numerically.
-            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and a.acctgroup='EXPENSES' and a.brancode=" & Val(aBranMain.Rows(y)("brancode")) & " "
+            ' The branch code is written as quoted text, so "01" and "1" stay apart and a code such
+            ' as "A1" is not read as 0.
+            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and a.acctgroup='EXPENSES' and a.brancode='" & Replace(Trim(aBranMain.Rows(y)("brancode")), "'", "''") & "' "
             mQuery = mQuery + "group by a.acctcode,a.acctdesc "
             mQuery = mQuery + "union all "
             mQuery = mQuery + "select a.acctcode,b.acctdesc,"
             For x As Integer = 0 To aBranMain.Rows.Count - 1
-                If Val(aBranMain.Rows(x)("brancode")) = Val(aBranMain.Rows(y)("brancode")) Then
+                If Trim(aBranMain.Rows(x)("brancode")) = Trim(aBranMain.Rows(y)("brancode")) Then
                     mQuery = mQuery + "sum(isnull(a.amount,0)*a.drcrsign) as Branch_" & Trim(aBranMain.Rows(x)("brancode")) & ","
                 Else
                     mQuery = mQuery + "0000000000.00 as Branch_" & Trim(aBranMain.Rows(x)("brancode")) & ","
@@ -754,7 +754,7 @@ Module FSModule
             ' sum of the row's Branch_ columns.
             mQuery = mQuery + "sum(isnull(a.amount,0)*a.drcrsign) as TAmount from (gltran a "
             mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.acctcode) "
-            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' and a.brancode=" & Val(aBranMain.Rows(y)("brancode")) & " "
+            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' and a.brancode='" & Replace(Trim(aBranMain.Rows(y)("brancode")), "'", "''") & "' "
             mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
             If Len(Trim(m_pctrdesc)) > 0 Then
                 mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -763,7 +763,7 @@ Module FSModule
             mQuery = mQuery + "union all "
             mQuery = mQuery + "select a.dracctcode,b.acctdesc,"
             For x As Integer = 0 To aBranMain.Rows.Count - 1
-                If Val(aBranMain.Rows(x)("brancode")) = Val(aBranMain.Rows(y)("brancode")) Then
+                If Trim(aBranMain.Rows(x)("brancode")) = Trim(aBranMain.Rows(y)("brancode")) Then
                     ' Link debits count plus and link credits count minus, the same sign rule as
                     ' the totals in GetExpenses.
                     mQuery = mQuery + "sum(isnull(a.dramount,0)) as Branch_" & Trim(aBranMain.Rows(x)("brancode")) & ","
@@ -773,7 +773,7 @@ Module FSModule
             Next
             mQuery = mQuery + "sum(isnull(a.dramount,0)*1) as TAmount from (gltranlink a "
             mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.dracctcode) "
-            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' and a.brancode=" & Val(aBranMain.Rows(y)("brancode")) & " "
+            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' and a.brancode='" & Replace(Trim(aBranMain.Rows(y)("brancode")), "'", "''") & "' "
             mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
             If Len(Trim(m_pctrdesc)) > 0 Then
                 mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
@@ -782,7 +782,7 @@ Module FSModule
             mQuery = mQuery + "union all "
             mQuery = mQuery + "select a.cracctcode,b.acctdesc,"
             For x As Integer = 0 To aBranMain.Rows.Count - 1
-                If Val(aBranMain.Rows(x)("brancode")) = Val(aBranMain.Rows(y)("brancode")) Then
+                If Trim(aBranMain.Rows(x)("brancode")) = Trim(aBranMain.Rows(y)("brancode")) Then
                     mQuery = mQuery + "sum(isnull(a.cramount,0)*-1) as Branch_" & Trim(aBranMain.Rows(x)("brancode")) & ","
                 Else
                     mQuery = mQuery + "0000000000.00 as Branch_" & Trim(aBranMain.Rows(x)("brancode")) & ","
@@ -790,7 +790,7 @@ Module FSModule
             Next
             mQuery = mQuery + "sum(isnull(a.cramount,0)*-1) as TAmount from (gltranlink a "
             mQuery = mQuery + "left join glaccts b on b.brancode=a.brancode and b.acctcode=a.cracctcode) "
-            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' and a.brancode=" & Val(aBranMain.Rows(y)("brancode")) & " "
+            mQuery = mQuery + "where (a.iscancel is null or a.iscancel<=0) and b.acctgroup='EXPENSES' and a.brancode='" & Replace(Trim(aBranMain.Rows(y)("brancode")), "'", "''") & "' "
             mQuery = mQuery + "and a.vochdate between '" & Format(m_datefm, sDtQuery) & "' and '" & Format(m_dateto, sDtQuery) & "' "
             If Len(Trim(m_pctrdesc)) > 0 Then
                 mQuery = mQuery + "and isnull(a.pctrdesc,'')='" & Replace(m_pctrdesc, "'", "''") & "' "
