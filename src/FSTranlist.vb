@@ -277,9 +277,9 @@ Public Class FSTranlist
 			recAge = DateDiff(DateInterval.Day, mdatefm, Now)
 			recAge = recAge + 1
 			If recAge > sReportLimitDays Then
-				' A rejected range is replaced by a 30-day window starting at the limit, and the
-				' report does not run until Show is pressed again.
-				mdatefm = Now.AddDays(sReportLimitDays * -1)
+				' A rejected range is replaced by a 30-day window starting at the earliest from-date
+				' that the check accepts, and the report does not run until Show is pressed again.
+				mdatefm = Now.AddDays((sReportLimitDays - 1) * -1)
 				mdateto = mdatefm.AddDays(30)
 				MsgBox("Please dont use date beyond { " & Format(mdatefm, sDTDefaultFMT) & " } ")
 				datefm.Value = mdatefm

@@ -116,9 +116,11 @@ Public Class FSTranlistTests
         f.datefm.Value = Today.AddDays(-60)
         Dim said As List(Of String) = Show()
         Assert.StartsWith("Please dont use date beyond", Assert.Single(said))
-        Assert.Equal(Today.AddDays(-30), f.datefm.Value.Date)
-        Assert.Equal(Today, f.dateto.Value.Date)
+        Assert.Equal(Today.AddDays(-29), f.datefm.Value.Date)
+        Assert.Equal(Today.AddDays(1), f.dateto.Value.Date)
         Assert.Equal(0, f.DataGridView1.Rows.Count)
+        ' The substituted range passes the check when Show is pressed again.
+        Assert.Equal({"Data not exist for selected criteria"}, Show())
     End Sub
 
     <Fact>
