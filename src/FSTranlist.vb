@@ -248,10 +248,9 @@ Public Class FSTranlist
 			If Len(Trim(sbranlist)) <> 0 Then
 				sbranlist = sbranlist & ","
 			End If
-			' Only the first character of each checked entry is taken as its branch code, so the
-			' IN list holds one-character codes; entries "1 - Main" and "3 - North" give 1,3. This
-			' relies on every brancode being one character long.
-			sbranlist = sbranlist & Microsoft.VisualBasic.Left(UCase(vtArr.ToString), 1)
+			' The text before " - " of each checked entry is taken as its branch code; entries
+			' "1 - Main" and "12 - East" give 1,12.
+			sbranlist = sbranlist & Split(UCase(vtArr.ToString), " - ")(0)
 		Next
 		If Not Len(Trim(sbranlist)) > 0 Then
 			MsgBox("Invalid Branch Selection!")
@@ -444,9 +443,9 @@ Public Class FSTranlist
 		Dim i As Integer
 		For i = 0 To BranchList.Items.Count - 1
 			BranchList.SelectedItem = i
-			' Only the first character of the entry is compared with sBranCode, the same rule Show
+			' The text before " - " of the entry is compared with sBranCode, the same rule Show
 			' uses to build its branch list.
-			If Val(Microsoft.VisualBasic.Left(UCase(BranchList.Items.Item(i).ToString), 1)) = sBranCode Then
+			If Val(Split(UCase(BranchList.Items.Item(i).ToString), " - ")(0)) = sBranCode Then
 				BranchList.SetItemCheckState(i, System.Windows.Forms.CheckState.Checked)
 			Else
 				BranchList.SetItemCheckState(i, System.Windows.Forms.CheckState.Unchecked)

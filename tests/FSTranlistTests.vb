@@ -176,6 +176,20 @@ Public Class FSTranlistTests
     End Sub
 
     <Fact>
+    Public Sub Branches_CodesOfTwoDigitsAreTakenWhole()
+        Exec("insert into adbranches values(12,'East',0)")
+        dtbranches = getdata(dsnCompType, dsnCompStr, "select brancode,brandesc from adbranches order by brancode")
+        f.Dispose()
+        f = Open()
+        f.BranAll.PerformClick()
+        f.BranDefault.PerformClick()
+        Assert.Equal({"1 - Main"}, f.BranchList.CheckedItems.Cast(Of Object).Select(Function(o) o.ToString()))
+        f.BranchList.SetItemChecked(0, False)
+        f.BranchList.SetItemChecked(2, True)
+        Assert.Equal({"Data not exist for selected criteria"}, Show())
+    End Sub
+
+    <Fact>
     Public Sub Preview_ShowsThePageOfVisibleRowsAndTotals()
         Show()
         Assert.Equal({"ShowHTMLRpt"}, CloseDialogs(Sub() f.cmdPrvw.PerformClick()))
