@@ -465,6 +465,7 @@ Public Class FSTranlist
 		With Adialog
 			.WebBrowser1.DocumentText = FileContent
 			.ShowDialog()
+			.Dispose()
 		End With
 	End Sub
 	''' <summary>
