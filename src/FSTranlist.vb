@@ -20,7 +20,7 @@ Public Class FSTranlist
 			Case Keys.Enter
 				' Only controls whose type name is exactly TextBox, ComboBox or DateTimePicker
 				' turn Enter into Tab. Other controls keep their normal Enter handling.
-				Dim ctlName As String = Me.ActiveControl.GetType().Name.Trim().ToString().ToUpper()
+				Dim ctlName As String = Me.ActiveControl.GetType().Name.Trim().ToUpper()
 				If ctlName = "TextBox".ToUpper Then
 					SendKeys.Send("{tab}")
 					Return True
@@ -39,7 +39,6 @@ Public Class FSTranlist
 		End Select
 	End Function
 	Private Sub FSTranList_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-		Dim vsomething As DataTable
 		Dim sFileName As String = ""
 		Dim sVersion As String = ""
 		Dim i As Integer
@@ -77,13 +76,12 @@ Public Class FSTranlist
 
 		BranchList.Enabled = True
 		BranchList.Items.Clear()
-		vsomething = dtbranches
 
-		For i = 0 To vsomething.Rows.Count - 1
-			BranchList.Items.Add(vsomething.Rows(i).Item("brancode") & " - " & vsomething.Rows(i).Item("brandesc"))
+		For i = 0 To dtbranches.Rows.Count - 1
+			BranchList.Items.Add(dtbranches.Rows(i).Item("brancode") & " - " & dtbranches.Rows(i).Item("brandesc"))
 			' The logged-in branch is checked at load. Show therefore finds a selection even when
 			' a single branch hides the list.
-			If vsomething.Rows(i).Item("brancode") = sBranCode Then
+			If dtbranches.Rows(i).Item("brancode") = sBranCode Then
 				BranchList.SetItemCheckState(i, System.Windows.Forms.CheckState.Checked)
 			End If
 		Next i
@@ -106,7 +104,7 @@ Public Class FSTranlist
 		pctrdesc.Text = ""
 
 	End Sub
-	Private Sub PurcRepo_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
+	Private Sub FSTranlist_Disposed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Disposed
 		Me.Cursor = Cursors.Default
 	End Sub
 
@@ -127,12 +125,12 @@ Public Class FSTranlist
 		' code.
 		itemdesc.Text = ""
 		If Len(Trim(itemcode.Text)) <> 0 Then
-			Dim itemdesc1 As DataTable
+			Dim dtItem As DataTable
 			mQuery = "Select itemdesc from icitems" & sYearTag & " where itemcode='" & Replace(itemcode.Text, "'", "''") & "' "
-			itemdesc1 = getdata(dsnCompType, dsnCompStr, mQuery)
+			dtItem = getdata(dsnCompType, dsnCompStr, mQuery)
 
-			If itemdesc1.Rows.Count >= 1 Then
-				itemdesc.Text = IIf(IsDBNull(itemdesc1.Rows(0).Item("itemdesc")), "", itemdesc1.Rows(0).Item("itemdesc"))
+			If dtItem.Rows.Count >= 1 Then
+				itemdesc.Text = IIf(IsDBNull(dtItem.Rows(0).Item("itemdesc")), "", dtItem.Rows(0).Item("itemdesc"))
 			Else
 				MsgBox("Invalid Item Code, Please re-enter correct one!")
 				itemcode.Focus()
@@ -156,13 +154,13 @@ Public Class FSTranlist
 	Private Sub brandcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles brandcode.LostFocus
 		branddesc.Text = ""
 		If Len(Trim(brandcode.Text)) <> 0 Then
-			Dim brandcode1 As DataTable
+			Dim dtBrand As DataTable
 			' Val turns text with no leading digits into 0, so the lookup then runs for brand 0.
 			mQuery = "Select branddesc from icitembrands where brandcode=" & Val(brandcode.Text) & " "
-			brandcode1 = getdata(dsnCompType, dsnCompStr, mQuery)
+			dtBrand = getdata(dsnCompType, dsnCompStr, mQuery)
 
-			If brandcode1.Rows.Count >= 1 Then
-				branddesc.Text = IIf(IsDBNull(brandcode1.Rows(0).Item("branddesc")), "", brandcode1.Rows(0).Item("branddesc"))
+			If dtBrand.Rows.Count >= 1 Then
+				branddesc.Text = IIf(IsDBNull(dtBrand.Rows(0).Item("branddesc")), "", dtBrand.Rows(0).Item("branddesc"))
 			Else
 				MsgBox("Invalid Code, Please re-enter correct one!")
 				brandcode.Focus()
@@ -186,14 +184,14 @@ Public Class FSTranlist
 	Private Sub acctcode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles acctcode.LostFocus
 		acctdesc.Text = ""
 		If Len(Trim(acctcode.Text)) <> 0 Then
-			Dim acctcode1 As DataTable
+			Dim dtAcct As DataTable
 			' The account is validated against the logged-in branch only, while the report applies
 			' it to every selected branch.
 			mQuery = "Select acctdesc from glaccts" & sYearTag & " where acctcode='" & Replace(acctcode.Text, "'", "''") & "' and brancode=" & sBranCode & " "
-			acctcode1 = getdata(dsnCompType, dsnCompStr, mQuery)
+			dtAcct = getdata(dsnCompType, dsnCompStr, mQuery)
 
-			If acctcode1.Rows.Count >= 1 Then
-				acctdesc.Text = IIf(IsDBNull(acctcode1.Rows(0).Item("acctdesc")), "", acctcode1.Rows(0).Item("acctdesc"))
+			If dtAcct.Rows.Count >= 1 Then
+				acctdesc.Text = IIf(IsDBNull(dtAcct.Rows(0).Item("acctdesc")), "", dtAcct.Rows(0).Item("acctdesc"))
 			Else
 				MsgBox("Invalid G/L Code, Please re-enter correct one!")
 				acctcode.Focus()
@@ -217,13 +215,13 @@ Public Class FSTranlist
 	Private Sub spercode_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles spercode.LostFocus
 		sperdesc.Text = ""
 		If Len(Trim(spercode.Text)) <> 0 Then
-			Dim acctcode1 As DataTable
+			Dim dtAcct As DataTable
 			' Sales persons are looked up in glaccts, the same table as customer accounts.
 			mQuery = "Select acctdesc from glaccts" & sYearTag & " where acctcode='" & Replace(spercode.Text, "'", "''") & "' and brancode=" & sBranCode & " "
-			acctcode1 = getdata(dsnCompType, dsnCompStr, mQuery)
+			dtAcct = getdata(dsnCompType, dsnCompStr, mQuery)
 
-			If acctcode1.Rows.Count >= 1 Then
-				sperdesc.Text = IIf(IsDBNull(acctcode1.Rows(0).Item("acctdesc")), "", acctcode1.Rows(0).Item("acctdesc"))
+			If dtAcct.Rows.Count >= 1 Then
+				sperdesc.Text = IIf(IsDBNull(dtAcct.Rows(0).Item("acctdesc")), "", dtAcct.Rows(0).Item("acctdesc"))
 			Else
 				MsgBox("Invalid G/L Code, Please re-enter correct one!")
 				spercode.Focus()
@@ -243,14 +241,14 @@ Public Class FSTranlist
 	End Sub
 	Private Sub cmdShowReport_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdShowReport.Click
 		sbranlist = ""
-		Dim vtArr As Object
-		For Each vtArr In BranchList.CheckedItems
+		Dim vtItem As Object
+		For Each vtItem In BranchList.CheckedItems
 			If Len(Trim(sbranlist)) <> 0 Then
 				sbranlist = sbranlist & ","
 			End If
 			' The text before " - " of each checked entry is taken as its branch code; entries
 			' "1 - Main" and "12 - East" give 1,12.
-			sbranlist = sbranlist & Split(UCase(vtArr.ToString), " - ")(0)
+			sbranlist = sbranlist & Split(UCase(vtItem.ToString), " - ")(0)
 		Next
 		If Not Len(Trim(sbranlist)) > 0 Then
 			MsgBox("Invalid Branch Selection!")
@@ -259,7 +257,7 @@ Public Class FSTranlist
 
 		misErrors = Nothing
 		If misErrors > 0 Then Exit Sub
-		Dim sumthin As DataTable
+		Dim dtReport As DataTable
 		mdatefm = datefm.Value
 		mdateto = dateto.Value
 		On Error Resume Next
@@ -347,23 +345,19 @@ Public Class FSTranlist
 
 		mQuery = mQuery & "order by a.brancode,a.vochdate,a.vochtype,a.vochno,f.branddesc,b.itemcode "
 
-		sumthin = New DataTable("RptTable")
-
-
-		sumthin = getdata(dsnCompType, dsnCompStr, mQuery)
+		dtReport = getdata(dsnCompType, dsnCompStr, mQuery)
 		' An empty result leaves the grid and totals from the previous run untouched.
-		If Not sumthin.Rows.Count > 0 Then
+		If Not dtReport.Rows.Count > 0 Then
 			Me.Cursor = Cursors.Default
 			MsgBox("Data not exist for selected criteria")
 			Exit Sub
 		End If
 
-		sumthin = New DataTable("RptTable")
 		' The query runs a second time. The column setup below names rowid, which the select list
 		' does not produce, so the grid has to be bound to this result and not the first one.
-		sumthin = getdataseq(dsnCompType, dsnCompStr, mQuery)
+		dtReport = getdataseq(dsnCompType, dsnCompStr, mQuery)
 
-		DataGridView1.DataSource = sumthin.DefaultView
+		DataGridView1.DataSource = dtReport.DefaultView
 		With DataGridView1
 			.ReadOnly = True
 			.AllowUserToAddRows = False
@@ -405,8 +399,8 @@ Public Class FSTranlist
 		Me.Cursor = Cursors.Default
 		On Error Resume Next
 		' If a sum fails, these boxes keep whatever they held before.
-		tsales.Text = sumthin.Compute("sum(SalesValue)", "")
-		tcost.Text = sumthin.Compute("sum(costamnt)", "")
+		tsales.Text = dtReport.Compute("sum(SalesValue)", "")
+		tcost.Text = dtReport.Compute("sum(costamnt)", "")
 		' Val reads each box's text only up to the first character it cannot parse as a number.
 		profloss.Text = Val(tsales.Text) - Val(tcost.Text)
 		On Error GoTo 0
@@ -473,7 +467,6 @@ Public Class FSTranlist
 	''' and from the three total boxes.
 	''' </summary>
 	Private Function ConvertToHtmlFile() As String
-		Dim FileContent As String = ""
 		Dim sb As New System.Text.StringBuilder()
 		sb.Append("<html xmlns='http://www.w3.org/1999/xhtml'>")
 		sb.Append("<head>")
@@ -493,15 +486,10 @@ Public Class FSTranlist
 		sb.Append("<center><h3>Item wise Profit / Loss</center></h3>")
 		sb.Append("<center><h3>For the Period : " & Format(datefm.Value, sDTDefaultFMT) & " - " & Format(dateto.Value, sDTDefaultFMT) & "</center></h3>")
 		sb.Append("<br />")
-		Dim sColumn As String = ""
 		Dim NumColumn As String = ""
 		Dim i As Integer
 		Dim j As Integer
 		Dim k As Integer
-		sColumn = "ROWID,BRANCODE,VOCHTYPE,VOCHNO,VOCHDATE,PRTYNAME,SPERDESC,TRANNO,ITEMCODE,ITEMDESC,BRANDDESC,"
-		sColumn = sColumn & "QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,SALESVALUE,COSTAMNT,PROFLOSS"
-
-		NumColumn = ""
 		NumColumn = "ROWID,TRANNO,QTY,RATE,AMOUNT,DISCPCT,DISCAMNT,STAXPCT,STAXAMNT,SALESVALUE,COSTAMNT,PROFLOSS"
 		sb.Append("<p class='ex1'>")
 		sb.Append("<table width='100%' align='center' border='1px' cellpadding='5' cellspacing='0' ")
@@ -591,8 +579,7 @@ Public Class FSTranlist
 		sb.Append("</p>")
 		sb.Append("</body>")
 		sb.Append("</html>")
-		FileContent = sb.ToString
-		Return FileContent
+		Return sb.ToString
 	End Function
 
 	Private Sub cmdExt_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdExt.Click
