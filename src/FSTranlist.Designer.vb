@@ -24,12 +24,12 @@ Partial Class FSTranlist
 	Private Sub InitializeComponent()
         Dim resources As System.ComponentModel.ComponentResourceManager = New System.ComponentModel.ComponentResourceManager(GetType(FSTranlist))
         Me.MenuStrip = New System.Windows.Forms.MenuStrip
-        Me.GeneralLedgerToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.CompanyProfileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.BranchLocationsToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.FileToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExportToExcelToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.ExportToPDFToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator7 = New System.Windows.Forms.ToolStripSeparator
-        Me.UsersManagementToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
-        Me.UserAccountsRestrictionToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.PrintPreviewToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
+        Me.PrintToPrinterToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
         Me.ToolStripSeparator8 = New System.Windows.Forms.ToolStripSeparator
         Me.ExitToolStripMenuItem2 = New System.Windows.Forms.ToolStripMenuItem
         Me.ExitToolStripMenuItem = New System.Windows.Forms.ToolStripMenuItem
@@ -43,7 +43,7 @@ Partial Class FSTranlist
         Me.BranDefault = New System.Windows.Forms.Button
         Me.BranAll = New System.Windows.Forms.Button
         Me.pctrdesc = New System.Windows.Forms.ComboBox
-        Me.txtpctrdesc = New System.Windows.Forms.Label
+        Me.lblpctrdesc = New System.Windows.Forms.Label
         Me.BranchList = New System.Windows.Forms.CheckedListBox
         Me.h_spercode = New System.Windows.Forms.Button
         Me.Label6 = New System.Windows.Forms.Label
@@ -89,48 +89,48 @@ Partial Class FSTranlist
         'MenuStrip
         '
         Me.MenuStrip.BackColor = System.Drawing.Color.Lavender
-        Me.MenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.GeneralLedgerToolStripMenuItem, Me.ExitToolStripMenuItem})
+        Me.MenuStrip.Items.AddRange(New System.Windows.Forms.ToolStripItem() {Me.FileToolStripMenuItem, Me.ExitToolStripMenuItem})
         Me.MenuStrip.Location = New System.Drawing.Point(0, 0)
         Me.MenuStrip.Name = "MenuStrip"
         Me.MenuStrip.Size = New System.Drawing.Size(1028, 24)
         Me.MenuStrip.TabIndex = 16
         Me.MenuStrip.Text = "MenuStrip"
         '
-        'GeneralLedgerToolStripMenuItem
+        'FileToolStripMenuItem
         '
-        Me.GeneralLedgerToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.CompanyProfileToolStripMenuItem, Me.BranchLocationsToolStripMenuItem, Me.ToolStripSeparator7, Me.UsersManagementToolStripMenuItem, Me.UserAccountsRestrictionToolStripMenuItem, Me.ToolStripSeparator8, Me.ExitToolStripMenuItem2})
-        Me.GeneralLedgerToolStripMenuItem.Name = "GeneralLedgerToolStripMenuItem"
-        Me.GeneralLedgerToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
-        Me.GeneralLedgerToolStripMenuItem.Text = "&File"
+        Me.FileToolStripMenuItem.DropDownItems.AddRange(New System.Windows.Forms.ToolStripItem() {Me.ExportToExcelToolStripMenuItem, Me.ExportToPDFToolStripMenuItem, Me.ToolStripSeparator7, Me.PrintPreviewToolStripMenuItem, Me.PrintToPrinterToolStripMenuItem, Me.ToolStripSeparator8, Me.ExitToolStripMenuItem2})
+        Me.FileToolStripMenuItem.Name = "FileToolStripMenuItem"
+        Me.FileToolStripMenuItem.Size = New System.Drawing.Size(37, 20)
+        Me.FileToolStripMenuItem.Text = "&File"
         '
-        'CompanyProfileToolStripMenuItem
+        'ExportToExcelToolStripMenuItem
         '
-        Me.CompanyProfileToolStripMenuItem.Name = "CompanyProfileToolStripMenuItem"
-        Me.CompanyProfileToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
-        Me.CompanyProfileToolStripMenuItem.Text = "Export to Excel"
+        Me.ExportToExcelToolStripMenuItem.Name = "ExportToExcelToolStripMenuItem"
+        Me.ExportToExcelToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.ExportToExcelToolStripMenuItem.Text = "Export to Excel"
         '
-        'BranchLocationsToolStripMenuItem
+        'ExportToPDFToolStripMenuItem
         '
-        Me.BranchLocationsToolStripMenuItem.Name = "BranchLocationsToolStripMenuItem"
-        Me.BranchLocationsToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
-        Me.BranchLocationsToolStripMenuItem.Text = "Export to PDF"
+        Me.ExportToPDFToolStripMenuItem.Name = "ExportToPDFToolStripMenuItem"
+        Me.ExportToPDFToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.ExportToPDFToolStripMenuItem.Text = "Export to PDF"
         '
         'ToolStripSeparator7
         '
         Me.ToolStripSeparator7.Name = "ToolStripSeparator7"
         Me.ToolStripSeparator7.Size = New System.Drawing.Size(149, 6)
         '
-        'UsersManagementToolStripMenuItem
+        'PrintPreviewToolStripMenuItem
         '
-        Me.UsersManagementToolStripMenuItem.Name = "UsersManagementToolStripMenuItem"
-        Me.UsersManagementToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
-        Me.UsersManagementToolStripMenuItem.Text = "Print Preview"
+        Me.PrintPreviewToolStripMenuItem.Name = "PrintPreviewToolStripMenuItem"
+        Me.PrintPreviewToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.PrintPreviewToolStripMenuItem.Text = "Print Preview"
         '
-        'UserAccountsRestrictionToolStripMenuItem
+        'PrintToPrinterToolStripMenuItem
         '
-        Me.UserAccountsRestrictionToolStripMenuItem.Name = "UserAccountsRestrictionToolStripMenuItem"
-        Me.UserAccountsRestrictionToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
-        Me.UserAccountsRestrictionToolStripMenuItem.Text = "Print to Printer"
+        Me.PrintToPrinterToolStripMenuItem.Name = "PrintToPrinterToolStripMenuItem"
+        Me.PrintToPrinterToolStripMenuItem.Size = New System.Drawing.Size(152, 22)
+        Me.PrintToPrinterToolStripMenuItem.Text = "Print to Printer"
         '
         'ToolStripSeparator8
         '
@@ -206,7 +206,7 @@ Partial Class FSTranlist
         Me.Cntr.Controls.Add(Me.BranDefault)
         Me.Cntr.Controls.Add(Me.BranAll)
         Me.Cntr.Controls.Add(Me.pctrdesc)
-        Me.Cntr.Controls.Add(Me.txtpctrdesc)
+        Me.Cntr.Controls.Add(Me.lblpctrdesc)
         Me.Cntr.Controls.Add(Me.BranchList)
         Me.Cntr.Controls.Add(Me.h_spercode)
         Me.Cntr.Controls.Add(Me.Label6)
@@ -272,15 +272,15 @@ Partial Class FSTranlist
         Me.pctrdesc.TabIndex = 452
         Me.pctrdesc.Visible = False
         '
-        'txtpctrdesc
+        'lblpctrdesc
         '
-        Me.txtpctrdesc.AutoSize = True
-        Me.txtpctrdesc.Location = New System.Drawing.Point(547, 83)
-        Me.txtpctrdesc.Name = "txtpctrdesc"
-        Me.txtpctrdesc.Size = New System.Drawing.Size(65, 13)
-        Me.txtpctrdesc.TabIndex = 451
-        Me.txtpctrdesc.Text = "Profit Center"
-        Me.txtpctrdesc.Visible = False
+        Me.lblpctrdesc.AutoSize = True
+        Me.lblpctrdesc.Location = New System.Drawing.Point(547, 83)
+        Me.lblpctrdesc.Name = "lblpctrdesc"
+        Me.lblpctrdesc.Size = New System.Drawing.Size(65, 13)
+        Me.lblpctrdesc.TabIndex = 451
+        Me.lblpctrdesc.Text = "Profit Center"
+        Me.lblpctrdesc.Visible = False
         '
         'BranchList
         '
@@ -699,12 +699,12 @@ Partial Class FSTranlist
 
     End Sub
     Friend WithEvents MenuStrip As System.Windows.Forms.MenuStrip
-    Friend WithEvents GeneralLedgerToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents CompanyProfileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents BranchLocationsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents FileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportToExcelToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ExportToPDFToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
-    Friend WithEvents UsersManagementToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
-    Friend WithEvents UserAccountsRestrictionToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintPreviewToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents PrintToPrinterToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ToolStripSeparator8 As System.Windows.Forms.ToolStripSeparator
     Friend WithEvents ExitToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents ExitToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
@@ -740,7 +740,7 @@ Partial Class FSTranlist
     Friend WithEvents Label1 As System.Windows.Forms.Label
     Friend WithEvents datefm As System.Windows.Forms.DateTimePicker
     Friend WithEvents pctrdesc As System.Windows.Forms.ComboBox
-    Friend WithEvents txtpctrdesc As System.Windows.Forms.Label
+    Friend WithEvents lblpctrdesc As System.Windows.Forms.Label
     Friend WithEvents BranDefault As System.Windows.Forms.Button
     Friend WithEvents BranAll As System.Windows.Forms.Button
     Friend WithEvents cmdPrvw As System.Windows.Forms.ToolStripButton

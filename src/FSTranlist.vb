@@ -91,7 +91,7 @@ Public Class FSTranlist
 		BranAll.Visible = snoofbranches > 1
 		BranDefault.Visible = snoofbranches > 1
 		BindProfCtrs()
-		txtpctrdesc.Visible = True
+		lblpctrdesc.Visible = True
 		pctrdesc.Visible = True
 	End Sub
 	Private Sub BindProfCtrs()
