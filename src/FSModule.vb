@@ -4,7 +4,6 @@ Module FSModule
     ''' text only ever belongs to the most recent call.
     ''' </summary>
     Private mQuery As String
-    Private mstrPass As String
 
     ''' <summary>
     ''' Turns a comma-separated branch list into the body of a SQL IN(...) list. Numeric items pass

@@ -6,7 +6,6 @@ Public Class FSTranlist
 
 	Dim misErrors As VariantType
 	Dim mQuery As String
-	Dim mErrMessage As String
 	Dim AlowAdd, AlowEdt, AlowDel, AlowPrnt, AlowExport, AlowEmail As Boolean
 
 
